@@ -1,19 +1,98 @@
-Imports LanviLio
-Imports Xunit
 
 ' All tests that may open a dialog stay in this one class, so that xunit runs them one at a time.
+' Each test gets a fresh stand-in service from stubs/ on a loopback port, reached as through http_proxy.
 Public Class DialogTests
+    Implements IDisposable
+
+    ReadOnly Service As Process
+    ReadOnly Dll As New GMADLL
+    ReadOnly Driver As New Timer With {.Interval = 50}
+    ReadOnly Messages As New List(Of String)
+
+    Public Sub New()
+        Dim free As New TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, IPEndPoint).Port
+        free.Stop()
+        Service = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ScoresService.exe") & """ " & port & " game1 alice:secret") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Service.StandardOutput.ReadLine()
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Driver.Dispose()
+        Service.Kill()
+    End Sub
+
+    ' Acts as the user on the dialogs as they open: pairs of the form expected (a MsgBox by its title) and what to do on it.
+    Private Sub Drive(ParamArray steps() As Object)
+        Dim i = 0, last As Form = Nothing
+        AddHandler Driver.Tick,
+            Sub()
+                If Application.OpenForms.Count = 0 OrElse i >= steps.Length Then Return
+                Dim f = Application.OpenForms(Application.OpenForms.Count - 1)
+                If f Is last OrElse (f.Name <> steps(i) AndAlso f.Text <> steps(i)) Then Return
+                last = f
+                f.BeginInvoke(steps(i + 1), f)
+                i += 2
+            End Sub
+        Driver.Start()
+    End Sub
+
+    Private Shared Sub Click(f As Form, button As String)
+        CType(f.Controls.Find(button, True)(0), Button).PerformClick()
+    End Sub
+
+    Private Shared Function LogInAs(user As String, password As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.Find("txtUsername", True)(0).Text = user
+                   f.Controls.Find("txtPassword", True)(0).Text = password
+                   Click(f, "btnLogIn")
+               End Sub
+    End Function
+
+    Private Function Answer() As Action(Of Form)
+        Return Sub(f)
+                   Messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                   f.Close()
+               End Sub
+    End Function
 
     <Fact>
     Public Sub EveryJobAnswersNothingUntilSetGameSucceeds()
-        Dim dll As New GMADLL
-        Assert.Equal(0.0, dll.SetGame("anykey"))
-        Assert.Equal(0.0, dll.ShowLogIn())
-        Assert.Equal(0.0, dll.AddScore(100))
-        Assert.Equal("", dll.GetScore(0))
-        Assert.Equal(0.0, dll.AddAchievement(1, "First"))
-        Assert.Equal(0.0, dll.GetAchievement(1))
-        Assert.Equal(0.0, dll.CheckLoggedIn())
+        Assert.Equal(0.0, Dll.SetGame("anykey"))
+        Assert.Equal(0.0, Dll.ShowLogIn())
+        Assert.Equal(0.0, Dll.AddScore(100))
+        Assert.Equal("", Dll.GetScore(0))
+        Assert.Equal(0.0, Dll.AddAchievement(1, "First"))
+        Assert.Equal(0.0, Dll.GetAchievement(1))
+        Assert.Equal(0.0, Dll.CheckLoggedIn())
+    End Sub
+
+    <Fact>
+    Public Sub SetGameKnowsOnlyTheServiceGames()
+        Assert.Equal(0.0, Dll.SetGame("game2"))
+        Assert.Equal(1.0, Dll.SetGame("game1"))
+    End Sub
+
+    <Fact>
+    Public Sub ShowLogInLogsInWithTheRightPassword()
+        Dll.SetGame("game1")
+        Drive("LogIn", LogInAs("alice", "secret"))
+        Assert.Equal(1.0, Dll.ShowLogIn())
+        Assert.Equal(1.0, Dll.CheckLoggedIn())
+    End Sub
+
+    <Fact>
+    Public Sub ShowLogInShowsEachErrorThenTheDialogAgainUntilCancel()
+        Dll.SetGame("game1")
+        Drive("LogIn", LogInAs("alice", "wrong"), "Log In Error", Answer(),
+              "LogIn", LogInAs("bob", "secret"), "Log In Error", Answer(),
+              "LogIn", LogInAs("", "secret"), "Log In Error", Answer(),
+              "LogIn", Sub(f) Click(f, "btnCancel"))
+        Assert.Equal(0.0, Dll.ShowLogIn())
+        Assert.Equal({"Incorrect Password.", "Incorrect Username.", "You must enter a username and a password."}, Messages)
+        Assert.Equal(0.0, Dll.CheckLoggedIn())
     End Sub
 
 End Class
