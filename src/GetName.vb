@@ -23,6 +23,7 @@ Public Class GetName
     Private Sub returnName()
 
         parentDLL._RetName = txtName.Text
+        parentDLL.Canceled = False
         Me.Close()
 
     End Sub

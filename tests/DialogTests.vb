@@ -51,6 +51,18 @@ Public Class DialogTests
                End Sub
     End Function
 
+    Private Shared Function AddAs(name As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.Find("txtName", True)(0).Text = name
+                   Click(f, "btnAddHighscore")
+               End Sub
+    End Function
+
+    Private Sub LogInAlice()
+        Drive("LogIn", LogInAs("alice", "secret"))
+        Assert.Equal(1.0, Dll.ShowLogIn())
+    End Sub
+
     Private Function Answer() As Action(Of Form)
         Return Sub(f)
                    Messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
@@ -78,8 +90,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ShowLogInLogsInWithTheRightPassword()
         Dll.SetGame("game1")
-        Drive("LogIn", LogInAs("alice", "secret"))
-        Assert.Equal(1.0, Dll.ShowLogIn())
+        LogInAlice()
         Assert.Equal(1.0, Dll.CheckLoggedIn())
     End Sub
 
@@ -93,6 +104,69 @@ Public Class DialogTests
         Assert.Equal(0.0, Dll.ShowLogIn())
         Assert.Equal({"Incorrect Password.", "Incorrect Username.", "You must enter a username and a password."}, Messages)
         Assert.Equal(0.0, Dll.CheckLoggedIn())
+    End Sub
+
+    <Fact>
+    Public Sub AddScoreLoggedInAddsUnderTheUser()
+        Dll.SetGame("game1")
+        LogInAlice()
+        Assert.Equal(1.0, Dll.AddScore(500))
+        Assert.Equal("alice:500;", Dll.GetScore(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddScoreAsGuestAsksForANameUntilOneIsGiven()
+        Dll.SetGame("game1")
+        Drive("GetName", AddAs(""), "Add Highscore Error", Answer(), "GetName", AddAs("Guest"))
+        Assert.Equal(1.0, Dll.AddScore(300))
+        Assert.Equal({"You must enter your name."}, Messages)
+        Assert.Equal("Guest:300;", Dll.GetScore(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddScoreDontAddStoresNothing()
+        Dll.SetGame("game1")
+        Drive("GetName", Sub(f) Click(f, "btnDontAdd"))
+        Assert.Equal(0.0, Dll.AddScore(300))
+        Assert.Equal("", Dll.GetScore(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddScoreLogInFromTheNameDialogAddsUnderTheUser()
+        Dll.SetGame("game1")
+        Drive("GetName", Sub(f) Click(f, "btnLogIn"), "LogIn", LogInAs("alice", "secret"))
+        Assert.Equal(1.0, Dll.AddScore(200))
+        Assert.Equal("alice:200;", Dll.GetScore(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddScoreNameAfterACanceledLogInIsStillAdded()
+        Dll.SetGame("game1")
+        Drive("GetName", Sub(f) Click(f, "btnLogIn"), "LogIn", Sub(f) Click(f, "btnCancel"), "GetName", AddAs("Guest"))
+        Assert.Equal(1.0, Dll.AddScore(100))
+        Assert.Equal("Guest:100;", Dll.GetScore(0))
+    End Sub
+
+    <Fact>
+    Public Sub GetScoreListsHighestFirstFromStartAt()
+        Dll.SetGame("game1")
+        LogInAlice()
+        For Each score In {100, 300, 200}
+            Dll.AddScore(score)
+        Next
+        Assert.Equal("alice:200;alice:100;", Dll.GetScore(1))
+    End Sub
+
+    <Fact>
+    Public Sub AchievementsNeedALogIn()
+        Dll.SetGame("game1")
+        Assert.Equal(0.0, Dll.AddAchievement(1, "First Win"))
+        Assert.Equal(0.0, Dll.GetAchievement(1))
+        LogInAlice()
+        Assert.Equal(0.0, Dll.GetAchievement(1))
+        Assert.Equal(1.0, Dll.AddAchievement(1, "First Win"))
+        Assert.Equal(1.0, Dll.GetAchievement(1))
+        Assert.Equal(0.0, Dll.GetAchievement(2))
     End Sub
 
 End Class
