@@ -23,25 +23,31 @@ Module ScoresService
         Do
             Dim context = listener.GetContext()
             Dim text = Answer(IO.Path.GetFileName(context.Request.Url.AbsolutePath), context.Request.QueryString)
-            If text Is Nothing Then context.Response.StatusCode = 404 Else context.Response.OutputStream.Write(Encoding.UTF8.GetBytes(text), 0, Encoding.UTF8.GetByteCount(text))
+            If text Is Nothing Then
+                context.Response.StatusCode = 404
+            Else
+                Dim body = Encoding.UTF8.GetBytes(text)
+                context.Response.OutputStream.Write(body, 0, body.Length)
+            End If
             context.Response.Close()
         Loop
     End Sub
 
     Function Answer(ByVal page As String, ByVal q As Specialized.NameValueCollection) As String
         Dim game = If(q("gamekey"), ""), user = If(q("username"), ""), crypt As String = Nothing
-        Dim userChecked = Scores.ContainsKey(game) AndAlso Crypts.TryGetValue(user, crypt) AndAlso crypt = q("phash")
+        Dim known = Scores.ContainsKey(game)
+        Dim userChecked = known AndAlso Crypts.TryGetValue(user, crypt) AndAlso crypt = q("phash")
         Select Case page
             Case "validategame.php"
-                Return If(Scores.ContainsKey(game), "good", "bad")
+                Return If(known, "good", "bad")
             Case "getcrypt.php"
                 Return If(Crypts.TryGetValue(user, crypt), crypt, "ude")
             Case "addscore.php"
-                If Not (userChecked Or (q("notuser") = "1" And Scores.ContainsKey(game))) Then Return "bad"
+                If Not (userChecked Or (q("notuser") = "1" And known)) Then Return "bad"
                 Scores(game).Add(New KeyValuePair(Of String, Double)(user, CDbl(q("score"))))
                 Return "good"
             Case "getscores.php"
-                If Not Scores.ContainsKey(game) Then Return ""
+                If Not known Then Return ""
                 Return String.Concat(Scores(game).OrderByDescending(Function(s) s.Value).Skip(CInt(q("startat"))).Take(10).Select(Function(s) s.Key & ":" & s.Value & ";"))
             Case "addachievement.php"
                 If Not userChecked Then Return "bad"

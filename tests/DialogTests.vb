@@ -1,4 +1,3 @@
-
 ' All tests that may open a dialog stay in this one class, so that xunit runs them one at a time.
 ' Each test gets a fresh stand-in service from stubs/ on a loopback port, reached as through http_proxy.
 Public Class DialogTests
