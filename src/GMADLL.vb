@@ -77,7 +77,7 @@ Public Class GMADLL
             If _Username <> "" And _Password <> "" And Canceled = False Then
 
                 retStr = GetResult("http://obletec.example/gmadll/getcrypt.php?username=" + _Username)
-                If retStr <> "ude" Then
+                If retStr <> "ude" And retStr <> "" Then
 
                     hashstr = retStr.Substring(0, retStr.IndexOf(":"))
                     hashsalt = retStr.Substring(retStr.IndexOf(":") + 1)
@@ -158,7 +158,7 @@ Public Class GMADLL
 
                 ElseIf Canceled = False And _RetName <> "" Then
 
-                    retStr = GetResult("http://obletec.example/gmadll/addscore.php?notuser=1&username=" + _RetName + "&gamekey=" + _GameKey + "&score=" + CStr(pScore))
+                    retStr = GetResult("http://obletec.example/gmadll/addscore.php?notuser=1&username=" + Uri.EscapeDataString(_RetName) + "&gamekey=" + _GameKey + "&score=" + CStr(pScore))
 
                     If retStr = "good" Then
 
@@ -204,7 +204,7 @@ Public Class GMADLL
             If _LoggedIn Then
 
                 Dim retStr As String
-                retStr = GetResult("http://obletec.example/gmadll/addachievement.php?username=" + _Username + "&phash=" & _PasswordCrypt & "&aid=" & CStr(pAID) & "&atext=" & pAString & "&gamekey=" + _GameKey)
+                retStr = GetResult("http://obletec.example/gmadll/addachievement.php?username=" + _Username + "&phash=" & _PasswordCrypt & "&aid=" & CStr(pAID) & "&atext=" & Uri.EscapeDataString(pAString) & "&gamekey=" + _GameKey)
                 If retStr = "good" Then
 
                     Return 1
@@ -285,6 +285,8 @@ Public Class GMADLL
                 strLine = reader.ReadLine
             End While
 
+            reader.Close()
+            response.Close()
             Return sresult
 
         Catch ex As Exception

@@ -20,7 +20,7 @@ Public Class DialogTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Driver.Dispose()
-        Service.Kill()
+        If Not Service.HasExited Then Service.Kill()
     End Sub
 
     ' Acts as the user on the dialogs as they open: pairs of the form expected (a MsgBox by its title) and what to do on it.
@@ -103,6 +103,12 @@ Public Class DialogTests
         Assert.Equal(0.0, Dll.ShowLogIn())
         Assert.Equal({"Incorrect Password.", "Incorrect Username.", "You must enter a username and a password."}, Messages)
         Assert.Equal(0.0, Dll.CheckLoggedIn())
+        ' The service is gone: the request gets no answer at all
+        Service.Kill()
+        Service.WaitForExit()
+        Drive("LogIn", LogInAs("alice", "secret"), "Log In Error", Answer(), "LogIn", Sub(f) Click(f, "btnCancel"))
+        Assert.Equal(0.0, Dll.ShowLogIn())
+        Assert.Equal("Incorrect Username.", Messages.Last())
     End Sub
 
     <Fact>
@@ -116,10 +122,10 @@ Public Class DialogTests
     <Fact>
     Public Sub AddScoreAsGuestAsksForANameUntilOneIsGiven()
         Dll.SetGame("game1")
-        Drive("GetName", AddAs(""), "Add Highscore Error", Answer(), "GetName", AddAs("Guest"))
+        Drive("GetName", AddAs(""), "Add Highscore Error", Answer(), "GetName", AddAs("Tom & Jerry"))
         Assert.Equal(1.0, Dll.AddScore(300))
         Assert.Equal({"You must enter your name."}, Messages)
-        Assert.Equal("Guest:300;", Dll.GetScore(0))
+        Assert.Equal("Tom & Jerry:300;", Dll.GetScore(0))
     End Sub
 
     <Fact>
@@ -154,6 +160,10 @@ Public Class DialogTests
             Dll.AddScore(score)
         Next
         Assert.Equal("alice:200;alice:100;", Dll.GetScore(1))
+        ' Past the end the answer is empty, asked more times than the two connections Mono keeps to a host
+        For n = 1 To 3
+            Assert.Equal("", Dll.GetScore(3))
+        Next
     End Sub
 
     <Fact>
@@ -165,6 +175,7 @@ Public Class DialogTests
         Assert.Equal(0.0, Dll.GetAchievement(1))
         Assert.Equal(1.0, Dll.AddAchievement(1, "First Win"))
         Assert.Equal(1.0, Dll.GetAchievement(1))
+        Assert.Equal(1.0, Dll.AddAchievement(3, "Level #3"))
         Assert.Equal(0.0, Dll.GetAchievement(2))
     End Sub
 
