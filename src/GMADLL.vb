@@ -144,13 +144,13 @@ Public Class GMADLL
             Else 'need to add score as not user
 
                 'Show name box with form's parent as this form
-                Dim fingetname As New GetName
+                Dim fgetname As New GetName
                 Dim retStr As String
 
                 Canceled = False
                 _RetName = ""
-                fingetname.parentDLL = Me
-                fingetname.ShowDialog()
+                fgetname.parentDLL = Me
+                fgetname.ShowDialog()
 
                 If Canceled Then
 
