@@ -188,8 +188,7 @@ Public Class GMADLL
 
         If Connected() Then
 
-            Dim retStr As String = GetResult("http://obletec.example/gmadll/getscores.php?gamekey=" + _GameKey + "&startat=" + CStr(pStartAt))
-            Return retStr
+            Return GetResult("http://obletec.example/gmadll/getscores.php?gamekey=" + _GameKey + "&startat=" + CStr(pStartAt))
 
         End If
 
